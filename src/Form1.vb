@@ -1,0 +1,403 @@
+Public Class Form1
+
+    '主に前半がプログラム参照資料を翻訳
+    Dim mypath As String
+    'ファイルを取り込み
+    Dim prYA As Integer
+    Dim prYB As String
+
+    '単語数を定義
+    'ファイル内のデータのカウント数　処理１
+    Dim prA As Integer
+    '\t\nを区切りとして取り出したデータ数カウント数
+    Dim prB As Integer
+    '文を抜き出すカウント数　EOSをカウントしない　処理3
+    Dim prK As Integer
+    '重複なしのカウント数　処理4
+    Dim prL As Integer
+    '文のカウントする　処理6
+    Dim prM As Integer
+    '文を検出してから単語をカウントする用　処理7
+    Dim prN As Integer
+    'データを何個づつ引き出すか、シャッフルする　処理8
+    Dim prC As Integer
+    'ファイル内の文をカウントする
+    Dim prQ As Integer
+
+    Dim prAA As Integer
+    Dim prAN As String
+    '開根数
+    Dim prZZ As Integer
+    '最適勝利ノードの座標
+    Dim prQA As Integer
+    Dim prQB As Integer
+    '近傍の半径
+    Dim prDD As Integer
+    '学習率
+    Dim prFA As Single
+    Dim prSS() As String = New String(1000) {}
+    Dim prCo() As String = New String(1000) {}
+    Dim prIro() As String = New String(1000) {}
+    Dim prCA(,) As Integer = New Integer(75, 75) {}
+    Dim prMix() As String = New String(1000) {}
+    Dim chasen As String
+    Dim prDK() As String = New String(20000) {}
+    Dim prD(,) As String = New String(20000, 2) {}
+    Dim Spt() As String
+    Dim prS(,) As String = New String(20000, 2) {}
+    Dim prEE(,) As Single = New Single(1000, 20000) {}
+    Dim prE(,) As String = New String(20000, 2) {}
+    Dim prW(,,) As Single = New Single(75, 75, 20000) {}
+    Dim prH(,) As Single = New Single(75, 75) {}
+    Dim prXN(,) As String = New String(75, 75) {}
+    Dim prG As Single
+    Dim m As MsgBoxResult
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        mypath = System.IO.Directory.GetCurrentDirectory
+    End Sub
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        'データフォルダをエクスプローラで探索
+        Dim myProcess As New System.Diagnostics.ProcessStartInfo
+        myProcess.FileName = (mypath + "\data")
+        myProcess.Verb = "explore"
+        System.Diagnostics.Process.Start(myProcess)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Label2.Visible = False
+        'データを取り込み
+        FileOpen(1, (mypath + "\data\data.txt"), OpenMode.Input)
+        prAA = 0
+        Do Until EOF(1)
+            prAA = prAA + 1
+
+            ' prSS holds entries 1..1000, so a longer file overruns it. Commas and quotes are
+            ' replaced because data1.txt is read back with Input, which splits at commas.
+            prSS(prAA) = LineInput(1)
+            '文字列の置換わえ
+            prSS(prAA) = prSS(prAA).Replace(",", "，").Replace(" ", "").Replace("""", "").Replace(Chr(33088), "")
+
+        Loop
+
+
+        FileClose(1)
+
+        'データを書き出し,文字列の塊
+        FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Output)
+        For prYA As Integer = 1 To prAA
+            PrintLine(1, prSS(prYA))
+        Next
+        FileClose(1)
+
+
+        Label1.Visible = True
+
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        m = MsgBox("現在のマップを削除して新しいマップを作成します。よろしいですか？", MsgBoxStyle.YesNo)
+        '無(No)を指定した場合
+
+        If m = MsgBoxResult.No Then
+            ' 無（No）の分岐処理
+            Exit Sub
+        End If
+        'こっちは何もしない
+        Label2.Visible = False
+        Cursor.Current = Cursors.WaitCursor
+
+        '変数を初期化 
+        prA = 0 'ファイルを読み込む４行目から分布図を作成するに必要な配列が追加されていく
+        prK = 0
+        prL = 1
+        prM = 1
+        prN = 0
+        prC = 0
+        prQ = 0
+        FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Input)
+        Do Until EOF(1)
+            prA = prA + 1
+            Input(1, prCo(prA))
+        Loop
+        FileClose(1)
+
+        FileOpen(1, (mypath + "\data\idata.txt"), OpenMode.Input)
+        Do Until EOF(1)
+            prQ = prQ + 1
+            Input(1, prIro(prQ))
+        Loop
+        FileClose(1)
+
+        FileOpen(1, (mypath + "\data\conadata.txt"), OpenMode.Output)
+        For prYA As Integer = 1 To prA
+            prAN = CStr(prYA)
+            PrintLine(1, prAN + ":" + prCo(prYA))
+            'ここは絶対番号付き文章    
+            prMix(prYA) = prAN + ":" + prCo(prYA)
+        Next
+        FileClose(1)
+
+        chasen = """" + mypath + "\chasen\chasen.exe""" + " " + "-o" + " " + """" + mypath + "\data\rdata.txt""" + " " + """" + mypath + "\data\data1.txt"""
+        ' Waiting for ChaSen to exit ensures rdata.txt is complete before it is read.
+        Shell(chasen, AppWinStyle.MinimizedFocus, True)
+
+        '形態素解析から文書単語数カウント　重複あり
+        FileOpen(1, (mypath + "\data\rdata.txt "), OpenMode.Input)
+        prB = 0
+        Do Until EOF(1)
+            prB = prB + 1
+            Input(1, prDK(prB))
+        Loop
+        FileClose(1)
+
+        '文章を整形
+        For prYA As Integer = 1 To prB
+            If prDK(prYA) = "EOS" Then
+                prE(prYA, 1) = "EOS"
+            Else
+                ' Tokens are tab-split, and columns 2 and 3 are kept. A line with fewer than four
+                ' fields makes Spt(3) fail.
+                Spt = Split(prDK(prYA), vbTab, -1, CompareMethod.Binary)
+                prE(prYA, 1) = Spt(2)
+                prE(prYA, 2) = Spt(3)
+            End If
+        Next
+        '単語単独数の計測　prKは処理用　prLは処理結果の数
+        For prYA As Integer = 1 To prB
+            If prDK(prYA) = "EOS" Then
+            Else
+
+                prK = prK + 1
+                Spt = Split(prDK(prYA), vbTab, -1, CompareMethod.Binary)
+                prD(prK, 1) = Spt(2)
+                prD(prK, 2) = Spt(3)
+            End If
+        Next
+
+        ' The first token is stored without the particle and punctuation filters, and the loop
+        ' below starts at the second token. This is why prL starts at 1.
+        prS(1, 1) = prD(1, 1)
+        prS(1, 2) = prD(1, 2)
+
+        For prYA As Integer = 1 To prK - 1
+            For prYB As Integer = 1 To prL
+                '特定のデータを省く
+                If Mid(prD(prYA + 1, 1), 1, 2) = "" Then GoTo prNext
+                If Mid(prD(prYA + 1, 2), 1, 2) = "助詞" Then GoTo prNext
+                If Mid(prD(prYA + 1, 2), 1, 5) = "記号-句点" Then GoTo prNext
+                If Mid(prD(prYA + 1, 2), 1, 5) = "記号-読点" Then GoTo prNext
+
+                ' A token joins the vocabulary only if its column-2 and column-3 pair is not
+                ' already there.
+                If prS(prYB, 1) = prD(prYA + 1, 1) And prS(prYB, 2) = prD(prYA + 1, 2) Then GoTo prNext
+
+            Next
+            '次に書き込む記号の文字数の先決定
+            prS(prL + 1, 1) = prD(prYA + 1, 1)
+            prS(prL + 1, 2) = prD(prYA + 1, 2)
+
+            prL = prL + 1
+prNext:
+        Next
+
+        'データを入力項目に格納
+        For prYA As Integer = 1 To prB
+            If prE(prYA, 1) = "EOS" Then
+                prM = prM + 1
+            End If
+
+            For prYB As Integer = 1 To prL
+                ' Each occurrence in a sentence adds 0.3, and adding stops once the value reaches
+                ' 0.9. So a word counts at most three times: 0, 0.3, 0.6, about 0.9.
+                If prS(prYB, 1) = prE(prYA, 1) And prS(prYB, 2) = prE(prYA, 2) And prEE(prM, prYB) < 0.9 Then
+                    prEE(prM, prYB) = prEE(prM, prYB) + 0.3
+
+                End If
+            Next
+        Next
+
+        '開根数n（ｎ行ｎ列の正方形　ノード数が1000なら　31）それぞれのノードに入力データの数だけ重みベクトルを割り振る
+        prZZ = Math.Sqrt(prA * (2.5 + (Me.TrackBar1.Value * 2.5)))
+
+        'それぞれのノードに入力データの数だけ重みベクトルを割り振る
+        For prYA As Integer = 1 To prZZ
+            For prYB As Integer = 1 To prZZ
+                For prV As Integer = 1 To prL
+                    ' Start weights lie between 0.45 and 0.49, inside the 0–0.9 input range.
+                    ' Without Randomize, Rnd repeats its sequence on each program start.
+                    prW(prYA, prYB, prV) = (0.45 + 0.04 * (Rnd()))
+                Next
+            Next
+        Next
+
+        '開根数を保存
+        FileOpen(1, (mypath + "\data\zdata.txt"), OpenMode.Output)
+        ' The side length comes from the slider, whose value is only 0 or 1. For prA 100 this
+        ' gives Sqrt(250)→16 or Sqrt(500)→22 nodes. prW, prH, prXN and prCA stop at index 75, so
+        ' prZZ must stay at or below 75.
+        Print(1, prZZ)
+        FileClose(1)
+        '======================================================================
+        '重み置換
+        '======================================================================
+        For prT As Integer = 1 To prA * 500
+
+            ' prN runs from 1 to prA*500 and drives the linear decay of the radius prDD and the
+            ' rate prFA below. For example, with prZZ 30 and prA 100, at prN 25000 the radius is
+            ' Round(10*0.5)=5 and the rate is 0.2. Both reach 0 on the last step.
+            prN = prN + 1
+
+            prC = prC + 1 '入力を切り替える
+            ' Sentences are presented in file order, cycling 1..prA, so each one is presented 500
+            ' times.
+            If prC > prA Then prC = prC - prA
+
+            '個々のノードごとにあらかじめランダムに与えたベクトル
+            For prYA As Integer = 1 To prZZ
+                For prYB As Integer = 1 To prZZ
+                    '各要素に入力増幅値の２乗を加算
+                    prG = 0
+                    For prV As Integer = 1 To prL
+                        ' Squared Euclidean distance from each node to the current sentence. The
+                        ' square root is skipped because only the smallest value is used.
+                        prG = prG + (prW(prYA, prYB, prV) - prEE(prC, prV)) ^ 2
+                    Next
+
+                    prH(prYA, prYB) = prG
+                Next
+            Next
+            '超重要ポイント
+            '距離の最小値を探し、最適マッチングノードを探し出す
+            prQA = 1 'top X
+            prQB = 1 'top y
+            For prYA As Integer = 1 To prZZ
+                For prYB As Integer = 1 To prZZ
+                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQA = prYA
+                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQB = prYB
+                Next
+            Next
+
+            '近傍の範囲
+            '重み置換　鳥取大学の論文より
+            prDD = Math.Round(prZZ / 3 * (1 - (prN / (500 * prA))), 0)
+            '学習ルールによる重みベクトルの計算
+            prFA = 0.4 * (1 - (prN / (prA * 500)))
+            '最適マッチングノードより一番近い要素を計算
+            For prYA As Integer = 0 To prDD
+                ' This block updates the winner's row and column and the block toward higher
+                ' indices. Targets beyond prZZ are skipped.
+                For prYB As Integer = 0 To prDD
+                    If prQA + prYA > prZZ Then GoTo ReplaceWeight1
+                    If prQB + prYB > prZZ Then GoTo ReplaceWeight1
+                    For prV As Integer = 1 To prL
+                        prW(prQA + prYA, prQB + prYB, prV) = prW(prQA + prYA, prQB + prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA + prYA, prQB + prYB, prV))
+                    Next
+ReplaceWeight1:
+                Next
+            Next
+            ' prYB starts at 1 here, so the winner's own column, already moved by the first block,
+            ' is not moved twice.
+            For prYA As Integer = 0 To prDD
+                For prYB As Integer = 1 To prDD
+                    If prQA + prYA > prZZ Then GoTo ReplaceWeight2
+                    If prQB - prYB < 0 Then GoTo ReplaceWeight2
+                    For prV As Integer = 1 To prL
+                        prW(prQA + prYA, prQB - prYB, prV) = prW(prQA + prYA, prQB - prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA + prYA, prQB - prYB, prV))
+                    Next
+ReplaceWeight2:
+                Next
+            Next
+            ' prYA starts at 1 so the winner's own row is not moved twice. The 0..prDD square
+            ' around the winner is covered once in total by the four blocks.
+            For prYA As Integer = 1 To prDD
+                For prYB As Integer = 0 To prDD
+                    If prQA - prYA < 0 Then GoTo ReplaceWeight3
+                    If prQB + prYB > prZZ Then GoTo ReplaceWeight3
+                    For prV As Integer = 1 To prL
+                        prW(prQA - prYA, prQB + prYB, prV) = prW(prQA - prYA, prQB + prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA - prYA, prQB + prYB, prV))
+                    Next
+ReplaceWeight3:
+                Next
+            Next
+            For prYA As Integer = 1 To prDD
+                For prYB As Integer = 1 To prDD
+                    If prQA - prYA < 0 Then GoTo ReplaceWeight4
+                    If prQB - prYB < 0 Then GoTo ReplaceWeight4
+                    For prV As Integer = 1 To prL
+                        prW(prQA - prYA, prQB - prYB, prV) = prW(prQA - prYA, prQB - prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA - prYA, prQB - prYB, prV))
+                    Next
+ReplaceWeight4:
+                Next
+            Next
+        Next
+
+        '文と単語単独ごとにスキャニング　prAは文章数　文章が処理の主体. 単語ごとに処理重ねる
+        For prT As Integer = 1 To prA
+            For prYA As Integer = 1 To prZZ
+                For prYB As Integer = 1 To prZZ
+                    'prWは行列を表す
+                    '各単語要素に入力増幅値の２乗を加算
+                    prG = 0
+
+                    For prV As Integer = 1 To prL
+                        prG = prG + (prW(prYA, prYB, prV) - prEE(prT, prV)) ^ 2
+                    Next
+                    prH(prYA, prYB) = prG
+                Next
+            Next
+
+            '距離の最小値を探し、最適マッチングノードを探し出す
+            prQA = 1
+            prQB = 1
+            For prYA As Integer = 1 To prZZ
+                For prYB As Integer = 1 To prZZ
+                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQA = prYA
+                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQB = prYB
+                Next
+            Next
+
+            '文ごとにおける白黒の値を処理
+            '同じ場所に複数の文章が峻別された場合の処理
+            If prXN(prQA, prQB) <> "" And prCA(prQA, prQB) = prIro(prT) Then
+                prXN(prQA, prQB) = prXN(prQA, prQB) + "／" + prMix(prT)
+            Else
+                If prXN(prQA, prQB) <> "" Then
+                    prXN(prQA, prQB) = prXN(prQA, prQB) + "／" + prMix(prT)
+                    prCA(prQA, prQB) = 9
+                Else
+                    prXN(prQA, prQB) = prMix(prT)
+                    prCA(prQA, prQB) = prIro(prT)
+                End If
+
+
+            End If
+
+        Next
+
+        ' Both files are written row by row as prZZ*prZZ lines in the same order, and their side
+        ' length is stored in zdata.txt.
+        FileOpen(1, (mypath + "\data\xbun.txt"), OpenMode.Output)
+        For prYA As Integer = 1 To prZZ
+            For prYB As Integer = 1 To prZZ
+                PrintLine(1, prXN(prYA, prYB))
+            Next
+        Next
+        FileClose(1)
+
+        FileOpen(1, (mypath + "\data\cdata.txt"), OpenMode.Output)
+        For prYA As Integer = 1 To prZZ
+            For prYB As Integer = 1 To prZZ
+                PrintLine(1, prCA(prYA, prYB))
+            Next
+        Next
+        FileClose(1)
+
+        Label2.Visible = True
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Form2.Show()
+
+    End Sub
+End Class
