@@ -114,6 +114,7 @@ Public Class Form1
         prN = 0
         prC = 0
         prQ = 0
+        ReDim prXN(75, 75), prCA(75, 75), prEE(1000, 20000)
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Input)
         Do Until EOF(1)
             prA = prA + 1
@@ -142,7 +143,7 @@ Public Class Form1
         Shell(chasen, AppWinStyle.MinimizedFocus, True)
 
         '形態素解析から文書単語数カウント　重複あり
-        FileOpen(1, (mypath + "\data\rdata.txt "), OpenMode.Input)
+        FileOpen(1, (mypath + "\data\rdata.txt"), OpenMode.Input)
         prB = 0
         Do Until EOF(1)
             prB = prB + 1
