@@ -57,16 +57,18 @@ Public Class Form1Tests
     Public Sub MapCreationWritesEverySentenceOnce()
         Using prForm As Form1 = Start(
                 "data1.txt", "今日は天気がとても良い。" + vbCrLf + "明日は雨が降るそうだ。" + vbCrLf + "週末は晴れて暖かくなる。" + vbCrLf +
-                             "この本はとても面白い。" + vbCrLf + "図書館で新しい本を借りた。" + vbCrLf + "彼は毎晩小説を読んでいる。" + vbCrLf,
-                "idata.txt", "0" + vbCrLf + "0" + vbCrLf + "0" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf)
-            '小: 開根数は Sqrt(6 * 2.5) = 3.87 → 4
+                             "この本はとても面白い。" + vbCrLf + "図書館で新しい本を借りた。" + vbCrLf + "彼は毎晩小説を読んでいる。" + vbCrLf +
+                             "今日は天気がとても良い。" + vbCrLf + "この本はとても面白い。" + vbCrLf,
+                "idata.txt", "0" + vbCrLf + "0" + vbCrLf + "0" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf + "0" + vbCrLf + "0" + vbCrLf)
+            '同じ文は同じノードに入る（7は1と同じ白、8は4と混ざって9）
+            '小: 開根数は Sqrt(8 * 2.5) = 4.47 → 4
             CType(prForm.Controls("TrackBar1"), TrackBar).Value = 0
             ClickAndAnswer(prForm, "Button3", "Yes")
             ClickAndAnswer(prForm, "Button3", "Yes")
             Assert.True(prForm.Controls("Label2").Visible)
             Assert.Equal("4", File.ReadAllText(Path.Combine(mypath, "data", "zdata.txt")).Trim())
 
-            Dim prIdata() As String = {"", "0", "0", "0", "1", "1", "1"}
+            Dim prIdata() As String = {"", "0", "0", "0", "1", "1", "1", "0", "0"}
             Dim prXbun() As String = ReadData("xbun.txt")
             Dim prCdata() As String = ReadData("cdata.txt")
             Dim prSeen As New List(Of String)
@@ -82,6 +84,7 @@ Public Class Form1Tests
                 Dim prExpected As String = If(prCodes.Count = 0, "0", If(prCodes.Distinct().Count() > 1, "9", prCodes(0)))
                 Assert.Equal(prExpected, prCdata(prI).Trim())
             Next
+            Assert.Contains(" 9 ", prCdata)
             prSeen.Sort()
             Assert.Equal(ReadData("conadata.txt").OrderBy(Function(prLine) prLine), prSeen)
         End Using
