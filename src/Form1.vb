@@ -67,20 +67,23 @@ Public Class Form1
         Label2.Visible = False
         'データを取り込み
         FileOpen(1, (mypath + "\data\data.txt"), OpenMode.Input)
-        prAA = 0
-        Do Until EOF(1)
-            prAA = prAA + 1
+        Try
+            prAA = 0
+            Do Until EOF(1)
+                prAA = prAA + 1
 
-            ' prSS holds entries 1..1000, so a longer file overruns it. Commas and quotes are
-            ' replaced because data1.txt is read back with Input, which splits at commas.
-            prSS(prAA) = LineInput(1)
-            '文字列の置換わえ
-            prSS(prAA) = prSS(prAA).Replace(",", "，").Replace(" ", "").Replace("""", "").Replace(Chr(33088), "")
+                ' prSS holds entries 1..1000, so a longer file overruns it. Commas and quotes are
+                ' replaced because data1.txt is read back with Input, which splits at commas.
+                prSS(prAA) = LineInput(1)
+                '文字列の置換わえ
+                prSS(prAA) = prSS(prAA).Replace(",", "，").Replace(" ", "").Replace("""", "").Replace(Chr(33088), "")
 
-        Loop
+            Loop
 
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         'データを書き出し,文字列の塊
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Output)

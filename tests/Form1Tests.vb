@@ -55,20 +55,21 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub MapCreationWritesEverySentenceOnce()
-        Using prForm As Form1 = Start(
-                "data1.txt", "今日は天気がとても良い。" + vbCrLf + "明日は雨が降るそうだ。" + vbCrLf + "週末は晴れて暖かくなる。" + vbCrLf +
-                             "この本はとても面白い。" + vbCrLf + "図書館で新しい本を借りた。" + vbCrLf + "彼は毎晩小説を読んでいる。" + vbCrLf +
-                             "今日は天気がとても良い。" + vbCrLf + "この本はとても面白い。" + vbCrLf,
-                "idata.txt", "0" + vbCrLf + "0" + vbCrLf + "0" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf + "1" + vbCrLf + "0" + vbCrLf + "0" + vbCrLf)
+        Dim prData() As String = {"今日は天気がとても良い。", "明日は雨が降るそうだ。", "週末は晴れて暖かくなる。", "この本はとても面白い。",
+                                 "図書館で新しい本を借りた。", "彼は毎晩小説を読んでいる。", "今日は天気がとても良い。", "この本はとても面白い。"}
+        Dim prIdata() As String = {"", "0", "0", "0", "1", "1", "1", "0", "0"}
+        '前のマップ（逆順の文、すべて黒）の文、単語、白黒は残らない
+        Using prForm As Form1 = Start("data1.txt", String.Join(vbCrLf, prData.Reverse()) + vbCrLf, "idata.txt", String.Join(vbCrLf, Enumerable.Repeat("1", 8)) + vbCrLf)
             '同じ文は同じノードに入る（7は1と同じ白、8は4と混ざって9）
             '小: 開根数は Sqrt(8 * 2.5) = 4.47 → 4
             CType(prForm.Controls("TrackBar1"), TrackBar).Value = 0
             ClickAndAnswer(prForm, "Button3", "Yes")
+            File.WriteAllText(Path.Combine(mypath, "data", "data1.txt"), String.Join(vbCrLf, prData) + vbCrLf)
+            File.WriteAllText(Path.Combine(mypath, "data", "idata.txt"), String.Join(vbCrLf, prIdata.Skip(1)) + vbCrLf)
             ClickAndAnswer(prForm, "Button3", "Yes")
             Assert.True(prForm.Controls("Label2").Visible)
             Assert.Equal("4", File.ReadAllText(Path.Combine(mypath, "data", "zdata.txt")).Trim())
 
-            Dim prIdata() As String = {"", "0", "0", "0", "1", "1", "1", "0", "0"}
             Dim prXbun() As String = ReadData("xbun.txt")
             Dim prCdata() As String = ReadData("cdata.txt")
             Dim prSeen As New List(Of String)
