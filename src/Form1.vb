@@ -8,7 +8,7 @@ Public Class Form1
 
     '単語数を定義
     'ファイル内のデータのカウント数　処理１
-    Dim prA As Integer
+    Dim prSentenceCount As Integer
     '\t\nを区切りとして取り出したデータ数カウント数
     Dim prB As Integer
     '文を抜き出すカウント数　EOSをカウントしない　処理3
@@ -22,10 +22,10 @@ Public Class Form1
     'データを何個づつ引き出すか、シャッフルする　処理8
     Dim prC As Integer
     'ファイル内の文をカウントする
-    Dim prQ As Integer
+    Dim prCodeCount As Integer
 
-    Dim prAA As Integer
-    Dim prAN As String
+    Dim prLineCount As Integer
+    Dim prNumber As String
     '開根数
     Dim prZZ As Integer
     '最適勝利ノードの座標
@@ -35,8 +35,8 @@ Public Class Form1
     Dim prDD As Integer
     '学習率
     Dim prFA As Single
-    Dim prSS() As String = New String(1000) {}
-    Dim prCo() As String = New String(1000) {}
+    Dim prLines() As String = New String(1000) {}
+    Dim prSentences() As String = New String(1000) {}
     Dim prIro() As String = New String(1000) {}
     Dim prCA(,) As Integer = New Integer(75, 75) {}
     Dim prMix() As String = New String(1000) {}
@@ -51,7 +51,7 @@ Public Class Form1
     Dim prH(,) As Single = New Single(75, 75) {}
     Dim prXN(,) As String = New String(75, 75) {}
     Dim prG As Single
-    Dim m As MsgBoxResult
+    Dim prAnswer As MsgBoxResult
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mypath = System.IO.Directory.GetCurrentDirectory
     End Sub
@@ -68,15 +68,15 @@ Public Class Form1
         'データを取り込み
         FileOpen(1, (mypath + "\data\data.txt"), OpenMode.Input)
         Try
-            prAA = 0
+            prLineCount = 0
             Do Until EOF(1)
-                prAA = prAA + 1
+                prLineCount = prLineCount + 1
 
-                ' prSS holds entries 1..1000, so a longer file overruns it. Commas and quotes are
+                ' prLines holds entries 1..1000, so a longer file overruns it. Commas and quotes are
                 ' replaced because data1.txt is read back with Input, which splits at commas.
-                prSS(prAA) = LineInput(1)
+                prLines(prLineCount) = LineInput(1)
                 '文字列の置換わえ
-                prSS(prAA) = prSS(prAA).Replace(",", "，").Replace(" ", "").Replace("""", "").Replace(Chr(33088), "")
+                prLines(prLineCount) = prLines(prLineCount).Replace(",", "，").Replace(" ", "").Replace("""", "").Replace(Chr(33088), "")
 
             Loop
 
@@ -87,8 +87,8 @@ Public Class Form1
 
         'データを書き出し,文字列の塊
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Output)
-        For prYA As Integer = 1 To prAA
-            PrintLine(1, prSS(prYA))
+        For prYA As Integer = 1 To prLineCount
+            PrintLine(1, prLines(prYA))
         Next
         FileClose(1)
 
@@ -98,10 +98,10 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        m = MsgBox("現在のマップを削除して新しいマップを作成します。よろしいですか？", MsgBoxStyle.YesNo)
+        prAnswer = MsgBox("現在のマップを削除して新しいマップを作成します。よろしいですか？", MsgBoxStyle.YesNo)
         '無(No)を指定した場合
 
-        If m = MsgBoxResult.No Then
+        If prAnswer = MsgBoxResult.No Then
             ' 無（No）の分岐処理
             Exit Sub
         End If
@@ -110,34 +110,34 @@ Public Class Form1
         Cursor.Current = Cursors.WaitCursor
 
         '変数を初期化 
-        prA = 0 'ファイルを読み込む４行目から分布図を作成するに必要な配列が追加されていく
+        prSentenceCount = 0 'ファイルを読み込む４行目から分布図を作成するに必要な配列が追加されていく
         prK = 0
         prL = 1
         prM = 1
         prN = 0
         prC = 0
-        prQ = 0
+        prCodeCount = 0
         ReDim prXN(75, 75), prCA(75, 75), prEE(1000, 20000)
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Input)
         Do Until EOF(1)
-            prA = prA + 1
-            Input(1, prCo(prA))
+            prSentenceCount = prSentenceCount + 1
+            Input(1, prSentences(prSentenceCount))
         Loop
         FileClose(1)
 
         FileOpen(1, (mypath + "\data\idata.txt"), OpenMode.Input)
         Do Until EOF(1)
-            prQ = prQ + 1
-            Input(1, prIro(prQ))
+            prCodeCount = prCodeCount + 1
+            Input(1, prIro(prCodeCount))
         Loop
         FileClose(1)
 
         FileOpen(1, (mypath + "\data\conadata.txt"), OpenMode.Output)
-        For prYA As Integer = 1 To prA
-            prAN = CStr(prYA)
-            PrintLine(1, prAN + ":" + prCo(prYA))
+        For prYA As Integer = 1 To prSentenceCount
+            prNumber = CStr(prYA)
+            PrintLine(1, prNumber + ":" + prSentences(prYA))
             'ここは絶対番号付き文章    
-            prMix(prYA) = prAN + ":" + prCo(prYA)
+            prMix(prYA) = prNumber + ":" + prSentences(prYA)
         Next
         FileClose(1)
 
@@ -221,7 +221,7 @@ prNext:
         Next
 
         '開根数n（ｎ行ｎ列の正方形　ノード数が1000なら　31）それぞれのノードに入力データの数だけ重みベクトルを割り振る
-        prZZ = Math.Sqrt(prA * (2.5 + (Me.TrackBar1.Value * 2.5)))
+        prZZ = Math.Sqrt(prSentenceCount * (2.5 + (Me.TrackBar1.Value * 2.5)))
 
         'それぞれのノードに入力データの数だけ重みベクトルを割り振る
         For prYA As Integer = 1 To prZZ
@@ -236,25 +236,26 @@ prNext:
 
         '開根数を保存
         FileOpen(1, (mypath + "\data\zdata.txt"), OpenMode.Output)
-        ' The side length comes from the slider, whose value is only 0 or 1. For prA 100 this
-        ' gives Sqrt(250)→16 or Sqrt(500)→22 nodes. prW, prH, prXN and prCA stop at index 75, so
-        ' prZZ must stay at or below 75.
+        ' The side length comes from the slider, whose value is only 0 or 1. For prSentenceCount 100
+        ' this gives Sqrt(250)→16 or Sqrt(500)→22 nodes. prW, prH, prXN and prCA stop at index 75,
+        ' so prZZ must stay at or below 75.
         Print(1, prZZ)
         FileClose(1)
         '======================================================================
         '重み置換
         '======================================================================
-        For prT As Integer = 1 To prA * 500
+        For prT As Integer = 1 To prSentenceCount * 500
 
-            ' prN runs from 1 to prA*500 and drives the linear decay of the radius prDD and the
-            ' rate prFA below. For example, with prZZ 30 and prA 100, at prN 25000 the radius is
-            ' Round(10*0.5)=5 and the rate is 0.2. Both reach 0 on the last step.
+            ' prN runs from 1 to prSentenceCount*500 and drives the linear decay of the radius prDD
+            ' and the rate prFA below. For example, with prZZ 30 and prSentenceCount 100, at prN
+            ' 25000 the radius is Round(10*0.5)=5 and the rate is 0.2. Both reach 0 on the last
+            ' step.
             prN = prN + 1
 
             prC = prC + 1 '入力を切り替える
-            ' Sentences are presented in file order, cycling 1..prA, so each one is presented 500
-            ' times.
-            If prC > prA Then prC = prC - prA
+            ' Sentences are presented in file order, cycling 1..prSentenceCount, so each one is
+            ' presented 500 times.
+            If prC > prSentenceCount Then prC = prC - prSentenceCount
 
             '個々のノードごとにあらかじめランダムに与えたベクトル
             For prYA As Integer = 1 To prZZ
@@ -283,9 +284,9 @@ prNext:
 
             '近傍の範囲
             '重み置換　鳥取大学の論文より
-            prDD = Math.Round(prZZ / 3 * (1 - (prN / (500 * prA))), 0)
+            prDD = Math.Round(prZZ / 3 * (1 - (prN / (500 * prSentenceCount))), 0)
             '学習ルールによる重みベクトルの計算
-            prFA = 0.4 * (1 - (prN / (prA * 500)))
+            prFA = 0.4 * (1 - (prN / (prSentenceCount * 500)))
             '最適マッチングノードより一番近い要素を計算
             For prYA As Integer = 0 To prDD
                 ' This block updates the winner's row and column and the block toward higher
@@ -335,8 +336,8 @@ ReplaceWeight4:
             Next
         Next
 
-        '文と単語単独ごとにスキャニング　prAは文章数　文章が処理の主体. 単語ごとに処理重ねる
-        For prT As Integer = 1 To prA
+        '文と単語単独ごとにスキャニング　prSentenceCountは文章数　文章が処理の主体. 単語ごとに処理重ねる
+        For prT As Integer = 1 To prSentenceCount
             For prYA As Integer = 1 To prZZ
                 For prYB As Integer = 1 To prZZ
                     'prWは行列を表す
