@@ -10,13 +10,13 @@ Public Class Form1
     'ファイル内のデータのカウント数　処理１
     Dim prSentenceCount As Integer
     '\t\nを区切りとして取り出したデータ数カウント数
-    Dim prB As Integer
+    Dim prRdataCount As Integer
     '文を抜き出すカウント数　EOSをカウントしない　処理3
-    Dim prK As Integer
+    Dim prWordCount As Integer
     '重複なしのカウント数　処理4
-    Dim prL As Integer
+    Dim prVocabularyCount As Integer
     '文のカウントする　処理6
-    Dim prM As Integer
+    Dim prSentenceNumber As Integer
     '文を検出してから単語をカウントする用　処理7
     Dim prN As Integer
     'データを何個づつ引き出すか、シャッフルする　処理8
@@ -41,12 +41,12 @@ Public Class Form1
     Dim prCA(,) As Integer = New Integer(75, 75) {}
     Dim prMix() As String = New String(1000) {}
     Dim chasen As String
-    Dim prDK() As String = New String(20000) {}
-    Dim prD(,) As String = New String(20000, 2) {}
+    Dim prRdataLines() As String = New String(20000) {}
+    Dim prWords(,) As String = New String(20000, 2) {}
     Dim Spt() As String
-    Dim prS(,) As String = New String(20000, 2) {}
-    Dim prEE(,) As Single = New Single(1000, 20000) {}
-    Dim prE(,) As String = New String(20000, 2) {}
+    Dim prVocabulary(,) As String = New String(20000, 2) {}
+    Dim prInputs(,) As Single = New Single(1000, 20000) {}
+    Dim prLineWords(,) As String = New String(20000, 2) {}
     Dim prW(,,) As Single = New Single(75, 75, 20000) {}
     Dim prH(,) As Single = New Single(75, 75) {}
     Dim prXN(,) As String = New String(75, 75) {}
@@ -111,13 +111,13 @@ Public Class Form1
 
         '変数を初期化 
         prSentenceCount = 0 'ファイルを読み込む４行目から分布図を作成するに必要な配列が追加されていく
-        prK = 0
-        prL = 1
-        prM = 1
+        prWordCount = 0
+        prVocabularyCount = 1
+        prSentenceNumber = 1
         prN = 0
         prC = 0
         prCodeCount = 0
-        ReDim prXN(75, 75), prCA(75, 75), prEE(1000, 20000)
+        ReDim prXN(75, 75), prCA(75, 75), prInputs(1000, 20000)
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Input)
         Do Until EOF(1)
             prSentenceCount = prSentenceCount + 1
@@ -147,74 +147,74 @@ Public Class Form1
 
         '形態素解析から文書単語数カウント　重複あり
         FileOpen(1, (mypath + "\data\rdata.txt"), OpenMode.Input)
-        prB = 0
+        prRdataCount = 0
         Do Until EOF(1)
-            prB = prB + 1
-            Input(1, prDK(prB))
+            prRdataCount = prRdataCount + 1
+            Input(1, prRdataLines(prRdataCount))
         Loop
         FileClose(1)
 
         '文章を整形
-        For prYA As Integer = 1 To prB
-            If prDK(prYA) = "EOS" Then
-                prE(prYA, 1) = "EOS"
+        For prYA As Integer = 1 To prRdataCount
+            If prRdataLines(prYA) = "EOS" Then
+                prLineWords(prYA, 1) = "EOS"
             Else
                 ' Tokens are tab-split, and columns 2 and 3 are kept. A line with fewer than four
                 ' fields makes Spt(3) fail.
-                Spt = Split(prDK(prYA), vbTab, -1, CompareMethod.Binary)
-                prE(prYA, 1) = Spt(2)
-                prE(prYA, 2) = Spt(3)
+                Spt = Split(prRdataLines(prYA), vbTab, -1, CompareMethod.Binary)
+                prLineWords(prYA, 1) = Spt(2)
+                prLineWords(prYA, 2) = Spt(3)
             End If
         Next
-        '単語単独数の計測　prKは処理用　prLは処理結果の数
-        For prYA As Integer = 1 To prB
-            If prDK(prYA) = "EOS" Then
+        '単語単独数の計測　prWordCountは処理用　prVocabularyCountは処理結果の数
+        For prYA As Integer = 1 To prRdataCount
+            If prRdataLines(prYA) = "EOS" Then
             Else
 
-                prK = prK + 1
-                Spt = Split(prDK(prYA), vbTab, -1, CompareMethod.Binary)
-                prD(prK, 1) = Spt(2)
-                prD(prK, 2) = Spt(3)
+                prWordCount = prWordCount + 1
+                Spt = Split(prRdataLines(prYA), vbTab, -1, CompareMethod.Binary)
+                prWords(prWordCount, 1) = Spt(2)
+                prWords(prWordCount, 2) = Spt(3)
             End If
         Next
 
         ' The first token is stored without the particle and punctuation filters, and the loop
-        ' below starts at the second token. This is why prL starts at 1.
-        prS(1, 1) = prD(1, 1)
-        prS(1, 2) = prD(1, 2)
+        ' below starts at the second token. This is why prVocabularyCount starts at 1.
+        prVocabulary(1, 1) = prWords(1, 1)
+        prVocabulary(1, 2) = prWords(1, 2)
 
-        For prYA As Integer = 1 To prK - 1
-            For prYB As Integer = 1 To prL
+        For prYA As Integer = 1 To prWordCount - 1
+            For prYB As Integer = 1 To prVocabularyCount
                 '特定のデータを省く
-                If Mid(prD(prYA + 1, 1), 1, 2) = "" Then GoTo prNext
-                If Mid(prD(prYA + 1, 2), 1, 2) = "助詞" Then GoTo prNext
-                If Mid(prD(prYA + 1, 2), 1, 5) = "記号-句点" Then GoTo prNext
-                If Mid(prD(prYA + 1, 2), 1, 5) = "記号-読点" Then GoTo prNext
+                If Mid(prWords(prYA + 1, 1), 1, 2) = "" Then GoTo prNext
+                If Mid(prWords(prYA + 1, 2), 1, 2) = "助詞" Then GoTo prNext
+                If Mid(prWords(prYA + 1, 2), 1, 5) = "記号-句点" Then GoTo prNext
+                If Mid(prWords(prYA + 1, 2), 1, 5) = "記号-読点" Then GoTo prNext
 
                 ' A token joins the vocabulary only if its column-2 and column-3 pair is not
                 ' already there.
-                If prS(prYB, 1) = prD(prYA + 1, 1) And prS(prYB, 2) = prD(prYA + 1, 2) Then GoTo prNext
+                If prVocabulary(prYB, 1) = prWords(prYA + 1, 1) And prVocabulary(prYB, 2) = prWords(prYA + 1, 2) Then GoTo prNext
 
             Next
             '次に書き込む記号の文字数の先決定
-            prS(prL + 1, 1) = prD(prYA + 1, 1)
-            prS(prL + 1, 2) = prD(prYA + 1, 2)
+            prVocabulary(prVocabularyCount + 1, 1) = prWords(prYA + 1, 1)
+            prVocabulary(prVocabularyCount + 1, 2) = prWords(prYA + 1, 2)
 
-            prL = prL + 1
+            prVocabularyCount = prVocabularyCount + 1
 prNext:
         Next
 
         'データを入力項目に格納
-        For prYA As Integer = 1 To prB
-            If prE(prYA, 1) = "EOS" Then
-                prM = prM + 1
+        For prYA As Integer = 1 To prRdataCount
+            If prLineWords(prYA, 1) = "EOS" Then
+                prSentenceNumber = prSentenceNumber + 1
             End If
 
-            For prYB As Integer = 1 To prL
+            For prYB As Integer = 1 To prVocabularyCount
                 ' Each occurrence in a sentence adds 0.3, and adding stops once the value reaches
                 ' 0.9. So a word counts at most three times: 0, 0.3, 0.6, about 0.9.
-                If prS(prYB, 1) = prE(prYA, 1) And prS(prYB, 2) = prE(prYA, 2) And prEE(prM, prYB) < 0.9 Then
-                    prEE(prM, prYB) = prEE(prM, prYB) + 0.3
+                If prVocabulary(prYB, 1) = prLineWords(prYA, 1) And prVocabulary(prYB, 2) = prLineWords(prYA, 2) And prInputs(prSentenceNumber, prYB) < 0.9 Then
+                    prInputs(prSentenceNumber, prYB) = prInputs(prSentenceNumber, prYB) + 0.3
 
                 End If
             Next
@@ -226,7 +226,7 @@ prNext:
         'それぞれのノードに入力データの数だけ重みベクトルを割り振る
         For prYA As Integer = 1 To prZZ
             For prYB As Integer = 1 To prZZ
-                For prV As Integer = 1 To prL
+                For prV As Integer = 1 To prVocabularyCount
                     ' Start weights lie between 0.45 and 0.49, inside the 0–0.9 input range.
                     ' Without Randomize, Rnd repeats its sequence on each program start.
                     prW(prYA, prYB, prV) = (0.45 + 0.04 * (Rnd()))
@@ -262,10 +262,10 @@ prNext:
                 For prYB As Integer = 1 To prZZ
                     '各要素に入力増幅値の２乗を加算
                     prG = 0
-                    For prV As Integer = 1 To prL
+                    For prV As Integer = 1 To prVocabularyCount
                         ' Squared Euclidean distance from each node to the current sentence. The
                         ' square root is skipped because only the smallest value is used.
-                        prG = prG + (prW(prYA, prYB, prV) - prEE(prC, prV)) ^ 2
+                        prG = prG + (prW(prYA, prYB, prV) - prInputs(prC, prV)) ^ 2
                     Next
 
                     prH(prYA, prYB) = prG
@@ -294,8 +294,8 @@ prNext:
                 For prYB As Integer = 0 To prDD
                     If prQA + prYA > prZZ Then GoTo ReplaceWeight1
                     If prQB + prYB > prZZ Then GoTo ReplaceWeight1
-                    For prV As Integer = 1 To prL
-                        prW(prQA + prYA, prQB + prYB, prV) = prW(prQA + prYA, prQB + prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA + prYA, prQB + prYB, prV))
+                    For prV As Integer = 1 To prVocabularyCount
+                        prW(prQA + prYA, prQB + prYB, prV) = prW(prQA + prYA, prQB + prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA + prYA, prQB + prYB, prV))
                     Next
 ReplaceWeight1:
                 Next
@@ -306,8 +306,8 @@ ReplaceWeight1:
                 For prYB As Integer = 1 To prDD
                     If prQA + prYA > prZZ Then GoTo ReplaceWeight2
                     If prQB - prYB < 0 Then GoTo ReplaceWeight2
-                    For prV As Integer = 1 To prL
-                        prW(prQA + prYA, prQB - prYB, prV) = prW(prQA + prYA, prQB - prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA + prYA, prQB - prYB, prV))
+                    For prV As Integer = 1 To prVocabularyCount
+                        prW(prQA + prYA, prQB - prYB, prV) = prW(prQA + prYA, prQB - prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA + prYA, prQB - prYB, prV))
                     Next
 ReplaceWeight2:
                 Next
@@ -318,8 +318,8 @@ ReplaceWeight2:
                 For prYB As Integer = 0 To prDD
                     If prQA - prYA < 0 Then GoTo ReplaceWeight3
                     If prQB + prYB > prZZ Then GoTo ReplaceWeight3
-                    For prV As Integer = 1 To prL
-                        prW(prQA - prYA, prQB + prYB, prV) = prW(prQA - prYA, prQB + prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA - prYA, prQB + prYB, prV))
+                    For prV As Integer = 1 To prVocabularyCount
+                        prW(prQA - prYA, prQB + prYB, prV) = prW(prQA - prYA, prQB + prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA - prYA, prQB + prYB, prV))
                     Next
 ReplaceWeight3:
                 Next
@@ -328,8 +328,8 @@ ReplaceWeight3:
                 For prYB As Integer = 1 To prDD
                     If prQA - prYA < 0 Then GoTo ReplaceWeight4
                     If prQB - prYB < 0 Then GoTo ReplaceWeight4
-                    For prV As Integer = 1 To prL
-                        prW(prQA - prYA, prQB - prYB, prV) = prW(prQA - prYA, prQB - prYB, prV) + prFA * (prEE(prC, prV) - prW(prQA - prYA, prQB - prYB, prV))
+                    For prV As Integer = 1 To prVocabularyCount
+                        prW(prQA - prYA, prQB - prYB, prV) = prW(prQA - prYA, prQB - prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA - prYA, prQB - prYB, prV))
                     Next
 ReplaceWeight4:
                 Next
@@ -344,8 +344,8 @@ ReplaceWeight4:
                     '各単語要素に入力増幅値の２乗を加算
                     prG = 0
 
-                    For prV As Integer = 1 To prL
-                        prG = prG + (prW(prYA, prYB, prV) - prEE(prT, prV)) ^ 2
+                    For prV As Integer = 1 To prVocabularyCount
+                        prG = prG + (prW(prYA, prYB, prV) - prInputs(prT, prV)) ^ 2
                     Next
                     prH(prYA, prYB) = prG
                 Next
