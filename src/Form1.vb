@@ -18,27 +18,27 @@ Public Class Form1
     '文のカウントする　処理6
     Dim prSentenceNumber As Integer
     '文を検出してから単語をカウントする用　処理7
-    Dim prN As Integer
+    Dim prStep As Integer
     'データを何個づつ引き出すか、シャッフルする　処理8
-    Dim prC As Integer
+    Dim prInput As Integer
     'ファイル内の文をカウントする
     Dim prCodeCount As Integer
 
     Dim prLineCount As Integer
     Dim prNumber As String
     '開根数
-    Dim prZZ As Integer
+    Dim prSide As Integer
     '最適勝利ノードの座標
-    Dim prQA As Integer
-    Dim prQB As Integer
+    Dim prBestRow As Integer
+    Dim prBestColumn As Integer
     '近傍の半径
-    Dim prDD As Integer
+    Dim prRadius As Integer
     '学習率
-    Dim prFA As Single
+    Dim prRate As Single
     Dim prLines() As String = New String(1000) {}
     Dim prSentences() As String = New String(1000) {}
     Dim prIro() As String = New String(1000) {}
-    Dim prCA(,) As Integer = New Integer(75, 75) {}
+    Dim prNodeCode(,) As Integer = New Integer(75, 75) {}
     Dim prMix() As String = New String(1000) {}
     Dim chasen As String
     Dim prRdataLines() As String = New String(20000) {}
@@ -47,10 +47,10 @@ Public Class Form1
     Dim prVocabulary(,) As String = New String(20000, 2) {}
     Dim prInputs(,) As Single = New Single(1000, 20000) {}
     Dim prLineWords(,) As String = New String(20000, 2) {}
-    Dim prW(,,) As Single = New Single(75, 75, 20000) {}
-    Dim prH(,) As Single = New Single(75, 75) {}
-    Dim prXN(,) As String = New String(75, 75) {}
-    Dim prG As Single
+    Dim prWeights(,,) As Single = New Single(75, 75, 20000) {}
+    Dim prDistances(,) As Single = New Single(75, 75) {}
+    Dim prNodeSentences(,) As String = New String(75, 75) {}
+    Dim prDistance As Single
     Dim prAnswer As MsgBoxResult
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mypath = System.IO.Directory.GetCurrentDirectory
@@ -114,10 +114,10 @@ Public Class Form1
         prWordCount = 0
         prVocabularyCount = 1
         prSentenceNumber = 1
-        prN = 0
-        prC = 0
+        prStep = 0
+        prInput = 0
         prCodeCount = 0
-        ReDim prXN(75, 75), prCA(75, 75), prInputs(1000, 20000)
+        ReDim prNodeSentences(75, 75), prNodeCode(75, 75), prInputs(1000, 20000)
         FileOpen(1, (mypath + "\data\data1.txt"), OpenMode.Input)
         Do Until EOF(1)
             prSentenceCount = prSentenceCount + 1
@@ -221,15 +221,15 @@ prNext:
         Next
 
         '開根数n（ｎ行ｎ列の正方形　ノード数が1000なら　31）それぞれのノードに入力データの数だけ重みベクトルを割り振る
-        prZZ = Math.Sqrt(prSentenceCount * (2.5 + (Me.TrackBar1.Value * 2.5)))
+        prSide = Math.Sqrt(prSentenceCount * (2.5 + (Me.TrackBar1.Value * 2.5)))
 
         'それぞれのノードに入力データの数だけ重みベクトルを割り振る
-        For prYA As Integer = 1 To prZZ
-            For prYB As Integer = 1 To prZZ
+        For prYA As Integer = 1 To prSide
+            For prYB As Integer = 1 To prSide
                 For prV As Integer = 1 To prVocabularyCount
                     ' Start weights lie between 0.45 and 0.49, inside the 0–0.9 input range.
                     ' Without Randomize, Rnd repeats its sequence on each program start.
-                    prW(prYA, prYB, prV) = (0.45 + 0.04 * (Rnd()))
+                    prWeights(prYA, prYB, prV) = (0.45 + 0.04 * (Rnd()))
                 Next
             Next
         Next
@@ -237,99 +237,98 @@ prNext:
         '開根数を保存
         FileOpen(1, (mypath + "\data\zdata.txt"), OpenMode.Output)
         ' The side length comes from the slider, whose value is only 0 or 1. For prSentenceCount 100
-        ' this gives Sqrt(250)→16 or Sqrt(500)→22 nodes. prW, prH, prXN and prCA stop at index 75,
-        ' so prZZ must stay at or below 75.
-        Print(1, prZZ)
+        ' this gives Sqrt(250)→16 or Sqrt(500)→22 nodes. prWeights, prDistances, prNodeSentences and
+        ' prNodeCode stop at index 75, so prSide must stay at or below 75.
+        Print(1, prSide)
         FileClose(1)
         '======================================================================
         '重み置換
         '======================================================================
         For prT As Integer = 1 To prSentenceCount * 500
 
-            ' prN runs from 1 to prSentenceCount*500 and drives the linear decay of the radius prDD
-            ' and the rate prFA below. For example, with prZZ 30 and prSentenceCount 100, at prN
-            ' 25000 the radius is Round(10*0.5)=5 and the rate is 0.2. Both reach 0 on the last
-            ' step.
-            prN = prN + 1
+            ' prStep runs from 1 to prSentenceCount*500 and drives the linear decay of prRadius and
+            ' prRate below. For example, with prSide 30 and prSentenceCount 100, at prStep 25000 the
+            ' radius is Round(10*0.5)=5 and the rate is 0.2. Both reach 0 on the last step.
+            prStep = prStep + 1
 
-            prC = prC + 1 '入力を切り替える
+            prInput = prInput + 1 '入力を切り替える
             ' Sentences are presented in file order, cycling 1..prSentenceCount, so each one is
             ' presented 500 times.
-            If prC > prSentenceCount Then prC = prC - prSentenceCount
+            If prInput > prSentenceCount Then prInput = prInput - prSentenceCount
 
             '個々のノードごとにあらかじめランダムに与えたベクトル
-            For prYA As Integer = 1 To prZZ
-                For prYB As Integer = 1 To prZZ
+            For prYA As Integer = 1 To prSide
+                For prYB As Integer = 1 To prSide
                     '各要素に入力増幅値の２乗を加算
-                    prG = 0
+                    prDistance = 0
                     For prV As Integer = 1 To prVocabularyCount
                         ' Squared Euclidean distance from each node to the current sentence. The
                         ' square root is skipped because only the smallest value is used.
-                        prG = prG + (prW(prYA, prYB, prV) - prInputs(prC, prV)) ^ 2
+                        prDistance = prDistance + (prWeights(prYA, prYB, prV) - prInputs(prInput, prV)) ^ 2
                     Next
 
-                    prH(prYA, prYB) = prG
+                    prDistances(prYA, prYB) = prDistance
                 Next
             Next
             '超重要ポイント
             '距離の最小値を探し、最適マッチングノードを探し出す
-            prQA = 1 'top X
-            prQB = 1 'top y
-            For prYA As Integer = 1 To prZZ
-                For prYB As Integer = 1 To prZZ
-                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQA = prYA
-                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQB = prYB
+            prBestRow = 1 'top X
+            prBestColumn = 1 'top y
+            For prYA As Integer = 1 To prSide
+                For prYB As Integer = 1 To prSide
+                    If prDistances(prYA, prYB) - prDistances(prBestRow, prBestColumn) < 0 Then prBestRow = prYA
+                    If prDistances(prYA, prYB) - prDistances(prBestRow, prBestColumn) < 0 Then prBestColumn = prYB
                 Next
             Next
 
             '近傍の範囲
             '重み置換　鳥取大学の論文より
-            prDD = Math.Round(prZZ / 3 * (1 - (prN / (500 * prSentenceCount))), 0)
+            prRadius = Math.Round(prSide / 3 * (1 - (prStep / (500 * prSentenceCount))), 0)
             '学習ルールによる重みベクトルの計算
-            prFA = 0.4 * (1 - (prN / (prSentenceCount * 500)))
+            prRate = 0.4 * (1 - (prStep / (prSentenceCount * 500)))
             '最適マッチングノードより一番近い要素を計算
-            For prYA As Integer = 0 To prDD
+            For prYA As Integer = 0 To prRadius
                 ' This block updates the winner's row and column and the block toward higher
-                ' indices. Targets beyond prZZ are skipped.
-                For prYB As Integer = 0 To prDD
-                    If prQA + prYA > prZZ Then GoTo ReplaceWeight1
-                    If prQB + prYB > prZZ Then GoTo ReplaceWeight1
+                ' indices. Targets beyond prSide are skipped.
+                For prYB As Integer = 0 To prRadius
+                    If prBestRow + prYA > prSide Then GoTo ReplaceWeight1
+                    If prBestColumn + prYB > prSide Then GoTo ReplaceWeight1
                     For prV As Integer = 1 To prVocabularyCount
-                        prW(prQA + prYA, prQB + prYB, prV) = prW(prQA + prYA, prQB + prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA + prYA, prQB + prYB, prV))
+                        prWeights(prBestRow + prYA, prBestColumn + prYB, prV) = prWeights(prBestRow + prYA, prBestColumn + prYB, prV) + prRate * (prInputs(prInput, prV) - prWeights(prBestRow + prYA, prBestColumn + prYB, prV))
                     Next
 ReplaceWeight1:
                 Next
             Next
             ' prYB starts at 1 here, so the winner's own column, already moved by the first block,
             ' is not moved twice.
-            For prYA As Integer = 0 To prDD
-                For prYB As Integer = 1 To prDD
-                    If prQA + prYA > prZZ Then GoTo ReplaceWeight2
-                    If prQB - prYB < 0 Then GoTo ReplaceWeight2
+            For prYA As Integer = 0 To prRadius
+                For prYB As Integer = 1 To prRadius
+                    If prBestRow + prYA > prSide Then GoTo ReplaceWeight2
+                    If prBestColumn - prYB < 0 Then GoTo ReplaceWeight2
                     For prV As Integer = 1 To prVocabularyCount
-                        prW(prQA + prYA, prQB - prYB, prV) = prW(prQA + prYA, prQB - prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA + prYA, prQB - prYB, prV))
+                        prWeights(prBestRow + prYA, prBestColumn - prYB, prV) = prWeights(prBestRow + prYA, prBestColumn - prYB, prV) + prRate * (prInputs(prInput, prV) - prWeights(prBestRow + prYA, prBestColumn - prYB, prV))
                     Next
 ReplaceWeight2:
                 Next
             Next
-            ' prYA starts at 1 so the winner's own row is not moved twice. The 0..prDD square
+            ' prYA starts at 1 so the winner's own row is not moved twice. The 0..prRadius square
             ' around the winner is covered once in total by the four blocks.
-            For prYA As Integer = 1 To prDD
-                For prYB As Integer = 0 To prDD
-                    If prQA - prYA < 0 Then GoTo ReplaceWeight3
-                    If prQB + prYB > prZZ Then GoTo ReplaceWeight3
+            For prYA As Integer = 1 To prRadius
+                For prYB As Integer = 0 To prRadius
+                    If prBestRow - prYA < 0 Then GoTo ReplaceWeight3
+                    If prBestColumn + prYB > prSide Then GoTo ReplaceWeight3
                     For prV As Integer = 1 To prVocabularyCount
-                        prW(prQA - prYA, prQB + prYB, prV) = prW(prQA - prYA, prQB + prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA - prYA, prQB + prYB, prV))
+                        prWeights(prBestRow - prYA, prBestColumn + prYB, prV) = prWeights(prBestRow - prYA, prBestColumn + prYB, prV) + prRate * (prInputs(prInput, prV) - prWeights(prBestRow - prYA, prBestColumn + prYB, prV))
                     Next
 ReplaceWeight3:
                 Next
             Next
-            For prYA As Integer = 1 To prDD
-                For prYB As Integer = 1 To prDD
-                    If prQA - prYA < 0 Then GoTo ReplaceWeight4
-                    If prQB - prYB < 0 Then GoTo ReplaceWeight4
+            For prYA As Integer = 1 To prRadius
+                For prYB As Integer = 1 To prRadius
+                    If prBestRow - prYA < 0 Then GoTo ReplaceWeight4
+                    If prBestColumn - prYB < 0 Then GoTo ReplaceWeight4
                     For prV As Integer = 1 To prVocabularyCount
-                        prW(prQA - prYA, prQB - prYB, prV) = prW(prQA - prYA, prQB - prYB, prV) + prFA * (prInputs(prC, prV) - prW(prQA - prYA, prQB - prYB, prV))
+                        prWeights(prBestRow - prYA, prBestColumn - prYB, prV) = prWeights(prBestRow - prYA, prBestColumn - prYB, prV) + prRate * (prInputs(prInput, prV) - prWeights(prBestRow - prYA, prBestColumn - prYB, prV))
                     Next
 ReplaceWeight4:
                 Next
@@ -338,40 +337,40 @@ ReplaceWeight4:
 
         '文と単語単独ごとにスキャニング　prSentenceCountは文章数　文章が処理の主体. 単語ごとに処理重ねる
         For prT As Integer = 1 To prSentenceCount
-            For prYA As Integer = 1 To prZZ
-                For prYB As Integer = 1 To prZZ
-                    'prWは行列を表す
+            For prYA As Integer = 1 To prSide
+                For prYB As Integer = 1 To prSide
+                    'prWeightsは行列を表す
                     '各単語要素に入力増幅値の２乗を加算
-                    prG = 0
+                    prDistance = 0
 
                     For prV As Integer = 1 To prVocabularyCount
-                        prG = prG + (prW(prYA, prYB, prV) - prInputs(prT, prV)) ^ 2
+                        prDistance = prDistance + (prWeights(prYA, prYB, prV) - prInputs(prT, prV)) ^ 2
                     Next
-                    prH(prYA, prYB) = prG
+                    prDistances(prYA, prYB) = prDistance
                 Next
             Next
 
             '距離の最小値を探し、最適マッチングノードを探し出す
-            prQA = 1
-            prQB = 1
-            For prYA As Integer = 1 To prZZ
-                For prYB As Integer = 1 To prZZ
-                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQA = prYA
-                    If prH(prYA, prYB) - prH(prQA, prQB) < 0 Then prQB = prYB
+            prBestRow = 1
+            prBestColumn = 1
+            For prYA As Integer = 1 To prSide
+                For prYB As Integer = 1 To prSide
+                    If prDistances(prYA, prYB) - prDistances(prBestRow, prBestColumn) < 0 Then prBestRow = prYA
+                    If prDistances(prYA, prYB) - prDistances(prBestRow, prBestColumn) < 0 Then prBestColumn = prYB
                 Next
             Next
 
             '文ごとにおける白黒の値を処理
             '同じ場所に複数の文章が峻別された場合の処理
-            If prXN(prQA, prQB) <> "" And prCA(prQA, prQB) = prIro(prT) Then
-                prXN(prQA, prQB) = prXN(prQA, prQB) + "／" + prMix(prT)
+            If prNodeSentences(prBestRow, prBestColumn) <> "" And prNodeCode(prBestRow, prBestColumn) = prIro(prT) Then
+                prNodeSentences(prBestRow, prBestColumn) = prNodeSentences(prBestRow, prBestColumn) + "／" + prMix(prT)
             Else
-                If prXN(prQA, prQB) <> "" Then
-                    prXN(prQA, prQB) = prXN(prQA, prQB) + "／" + prMix(prT)
-                    prCA(prQA, prQB) = 9
+                If prNodeSentences(prBestRow, prBestColumn) <> "" Then
+                    prNodeSentences(prBestRow, prBestColumn) = prNodeSentences(prBestRow, prBestColumn) + "／" + prMix(prT)
+                    prNodeCode(prBestRow, prBestColumn) = 9
                 Else
-                    prXN(prQA, prQB) = prMix(prT)
-                    prCA(prQA, prQB) = prIro(prT)
+                    prNodeSentences(prBestRow, prBestColumn) = prMix(prT)
+                    prNodeCode(prBestRow, prBestColumn) = prIro(prT)
                 End If
 
 
@@ -379,20 +378,20 @@ ReplaceWeight4:
 
         Next
 
-        ' Both files are written row by row as prZZ*prZZ lines in the same order, and their side
+        ' Both files are written row by row as prSide*prSide lines in the same order, and their side
         ' length is stored in zdata.txt.
         FileOpen(1, (mypath + "\data\xbun.txt"), OpenMode.Output)
-        For prYA As Integer = 1 To prZZ
-            For prYB As Integer = 1 To prZZ
-                PrintLine(1, prXN(prYA, prYB))
+        For prYA As Integer = 1 To prSide
+            For prYB As Integer = 1 To prSide
+                PrintLine(1, prNodeSentences(prYA, prYB))
             Next
         Next
         FileClose(1)
 
         FileOpen(1, (mypath + "\data\cdata.txt"), OpenMode.Output)
-        For prYA As Integer = 1 To prZZ
-            For prYB As Integer = 1 To prZZ
-                PrintLine(1, prCA(prYA, prYB))
+        For prYA As Integer = 1 To prSide
+            For prYB As Integer = 1 To prSide
+                PrintLine(1, prNodeCode(prYA, prYB))
             Next
         Next
         FileClose(1)
