@@ -59,7 +59,7 @@ Public Class Form1Tests
                                  "図書館で新しい本を借りた。", "彼は毎晩小説を読んでいる。", "今日は天気がとても良い。", "この本はとても面白い。"}
         Dim prIdata() As String = {"", "0", "0", "0", "1", "1", "1", "0", "0"}
         '前のマップ（逆順の文、すべて黒）の文、単語、白黒は残らない
-        Using prForm As Form1 = Start("data1.txt", String.Join(vbCrLf, prData.Reverse()) + vbCrLf, "idata.txt", String.Join(vbCrLf, Enumerable.Repeat("1", 8)) + vbCrLf)
+        Using prForm As Form1 = Start("data1.txt", String.Join(vbCrLf, prData.Reverse()) + vbCrLf, "idata.txt", String.Join(vbCrLf, Enumerable.Repeat("1", prData.Length)) + vbCrLf)
             '同じ文は同じノードに入る（7は1と同じ白、8は4と混ざって9）
             '小: 開根数は Sqrt(8 * 2.5) = 4.47 → 4
             CType(prForm.Controls("TrackBar1"), TrackBar).Value = 0
@@ -75,7 +75,7 @@ Public Class Form1Tests
             Dim prSeen As New List(Of String)
             Assert.Equal(16, prXbun.Length)
             Assert.Equal(16, prCdata.Length)
-            For prI As Integer = 0 To 15
+            For prI As Integer = 0 To prXbun.Length - 1
                 '空のノードは0、白黒が混ざると9
                 Dim prCodes As New List(Of String)
                 For Each prBun As String In prXbun(prI).Split({"／"}, StringSplitOptions.RemoveEmptyEntries)
