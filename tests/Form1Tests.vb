@@ -68,7 +68,7 @@ Public Class Form1Tests
             File.WriteAllText(Path.Combine(mypath, "data", "idata.txt"), String.Join(vbCrLf, prIdata.Skip(1)) + vbCrLf)
             ClickAndAnswer(prForm, "Button3", "Yes")
             Assert.True(prForm.Controls("Label2").Visible)
-            Assert.Equal("4", File.ReadAllText(Path.Combine(mypath, "data", "zdata.txt")).Trim())
+            Assert.Equal("4", ReadData("zdata.txt")(0).Trim())
 
             Dim prXbun() As String = ReadData("xbun.txt")
             Dim prCdata() As String = ReadData("cdata.txt")
